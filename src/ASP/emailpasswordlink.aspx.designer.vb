@@ -7,6 +7,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class passwords_shared_emailpasswordlink_aspx
         Inherits Global.passwords_shared_emailpasswordlink
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __fileDependencies As Object
@@ -702,7 +703,6 @@ Namespace ASP
             MyBase.FrameworkInitialize()
             Me.__BuildControlTree(Me)
             Me.AddWrappedFileDependencies(__fileDependencies)
-            Me.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
         End Sub
 
         <DebuggerNonUserCode()>
