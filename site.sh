@@ -63,7 +63,10 @@ start() {
 stop() {
     for name in nginx fastcgi mail sqlserver; do
         if [ -f "$RUN/$name.pid" ]; then
-            kill "$(cat "$RUN/$name.pid")" 2>/dev/null || true
+            local pid
+            pid=$(cat "$RUN/$name.pid")
+            kill "$pid" 2>/dev/null || true
+            timeout 20 tail --pid="$pid" -f /dev/null || true
             rm -f "$RUN/$name.pid"
         fi
     done
@@ -73,14 +76,11 @@ case "${1:-}" in
     start) start ;;
     stop) stop ;;
     test)
+        trap stop EXIT
         stop
         rm -rf "$RUN/database.sqlite" "$RUN/mail"
         start
-        set +e
         dotnet test tests/Tests.vbproj
-        status=$?
-        stop
-        exit $status
         ;;
     *) echo "usage: ./site.sh start|stop|test" >&2; exit 2 ;;
 esac
