@@ -58,6 +58,5 @@ Public Class RadComboBox
 End Class
 
 Public Enum RadComboBoxFilter
-    None
     Contains
 End Enum
