@@ -469,8 +469,8 @@ Namespace ASP
             ctrl.ToolbarMode = Telerik.Web.UI.EditorToolbarMode.ShowOnFocus
             ctrl.ToolsFile = "~/App_Data/RadEditorToolbarBasic.xml"
             ctrl.StripFormattingOptions = Telerik.Web.UI.EditorStripFormattingOptions.AllExceptNewLines
-            ctrl.EditModes = CType(System.Enum.ToObject(GetType(Telerik.Web.UI.EditModes), 5), Telerik.Web.UI.EditModes)
-            ctrl.ContentFilters = CType(System.Enum.ToObject(GetType(Telerik.Web.UI.EditorFilters), 98947), Telerik.Web.UI.EditorFilters)
+            ctrl.EditModes = Telerik.Web.UI.EditModes.Design Or Telerik.Web.UI.EditModes.Preview
+            ctrl.ContentFilters = CType(98947, Telerik.Web.UI.EditorFilters)
             Me.__BuildControl__control20(ctrl.CssFiles)
             Return ctrl
         End Function
