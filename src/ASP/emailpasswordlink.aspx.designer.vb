@@ -287,10 +287,8 @@ Namespace ASP
             ctrl.Filter = Telerik.Web.UI.RadComboBoxFilter.Contains
             ctrl.AllowCustomText = True
             ctrl.MarkFirstMatch = False
-            Dim size As Unit = New Unit(350.0R, UnitType.Pixel)
-            ctrl.Width = size
-            size = New Unit(150.0R, UnitType.Pixel)
-            ctrl.Height = size
+            ctrl.Width = New Unit(350.0R, UnitType.Pixel)
+            ctrl.Height = New Unit(150.0R, UnitType.Pixel)
             ctrl.Skin = "Metro"
             ctrl.DataSourceID = "SqlDataSource1"
             ctrl.DataTextField = "UserDetails"
@@ -351,8 +349,7 @@ Namespace ASP
             EmailSubject = ctrl
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "EmailSubject"
-            Dim size As Unit = New Unit(345.0R, UnitType.Pixel)
-            ctrl.Width = size
+            ctrl.Width = New Unit(345.0R, UnitType.Pixel)
             ctrl.MaxLength = 100
             ctrl.Text = ""
             Return ctrl
@@ -396,8 +393,7 @@ Namespace ASP
             Permalink = ctrl
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "Permalink"
-            Dim size As Unit = New Unit(345.0R, UnitType.Pixel)
-            ctrl.Width = size
+            ctrl.Width = New Unit(345.0R, UnitType.Pixel)
             Return ctrl
         End Function
 
@@ -460,10 +456,8 @@ Namespace ASP
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "RadEditor1"
             ctrl.Skin = "Metro"
-            Dim size As Unit = New Unit(655.0R, UnitType.Pixel)
-            ctrl.Width = size
-            size = New Unit(260.0R, UnitType.Pixel)
-            ctrl.Height = size
+            ctrl.Width = New Unit(655.0R, UnitType.Pixel)
+            ctrl.Height = New Unit(260.0R, UnitType.Pixel)
             ctrl.AutoResizeHeight = False
             ctrl.NewLineMode = Telerik.Web.UI.EditorNewLineModes.Br
             ctrl.ToolbarMode = Telerik.Web.UI.EditorToolbarMode.ShowOnFocus
@@ -512,8 +506,7 @@ Namespace ASP
             ValidationSummary1 = ctrl
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "ValidationSummary1"
-            Dim size As Unit = New Unit(67.0R, UnitType.Pixel)
-            ctrl.Height = size
+            ctrl.Height = New Unit(67.0R, UnitType.Pixel)
             ctrl.ShowMessageBox = True
             ctrl.ShowSummary = False
             Return ctrl
@@ -575,10 +568,8 @@ Namespace ASP
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "MainPanel"
             Dim parser As IParserAccessor
-            Dim size As Unit = New Unit(100.0R, UnitType.Percentage)
-            ctrl.Width = size
-            size = New Unit(100.0R, UnitType.Percentage)
-            ctrl.Height = size
+            ctrl.Width = New Unit(100.0R, UnitType.Percentage)
+            ctrl.Height = New Unit(100.0R, UnitType.Percentage)
             ctrl.CssClass = "mainPanel"
             Dim containerLiteral As LiteralControl = Me.__BuildControl__control10()
             parser = ctrl
