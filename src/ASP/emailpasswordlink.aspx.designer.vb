@@ -173,19 +173,15 @@ Namespace ASP
             Head1 = ctrl
             ctrl.ID = "Head1"
             Dim styleLink As HtmlLink = Me.__BuildControl__control3()
-            Dim scriptsLiteral As LiteralControl
-            Dim title As HtmlTitle
-            Dim headLiteral As Literal
-            Dim codeBlock As Telerik.Web.UI.RadCodeBlock
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(styleLink)
-            scriptsLiteral = Me.__BuildControl__control4()
+            Dim scriptsLiteral As LiteralControl = Me.__BuildControl__control4()
             parser.AddParsedSubObject(scriptsLiteral)
-            title = Me.__BuildControl__control5()
+            Dim title As HtmlTitle = Me.__BuildControl__control5()
             parser.AddParsedSubObject(title)
-            headLiteral = Me.__BuildControllitHead()
+            Dim headLiteral As Literal = Me.__BuildControllitHead()
             parser.AddParsedSubObject(headLiteral)
-            codeBlock = Me.__BuildControlRadCodeBlock1()
+            Dim codeBlock As Telerik.Web.UI.RadCodeBlock = Me.__BuildControlRadCodeBlock1()
             parser.AddParsedSubObject(codeBlock)
             Return ctrl
         End Function
@@ -567,12 +563,11 @@ Namespace ASP
             MainPanel = ctrl
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "MainPanel"
-            Dim parser As IParserAccessor
             ctrl.Width = New Unit(100.0R, UnitType.Percentage)
             ctrl.Height = New Unit(100.0R, UnitType.Percentage)
             ctrl.CssClass = "mainPanel"
             Dim containerLiteral As LiteralControl = Me.__BuildControl__control10()
-            parser = ctrl
+            Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(containerLiteral)
             Dim titleImage As Image = Me.__BuildControlImage2()
             parser.AddParsedSubObject(titleImage)
@@ -645,19 +640,15 @@ Namespace ASP
             form1 = ctrl
             ctrl.ID = "form1"
             Dim startLiteral As LiteralControl = Me.__BuildControl__control8()
-            Dim scriptManager As Telerik.Web.UI.RadScriptManager
-            Dim outerLiteral As LiteralControl
-            Dim panel As Telerik.Web.UI.RadAjaxPanel
-            Dim endLiteral As LiteralControl
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(startLiteral)
-            scriptManager = Me.__BuildControlRadScriptManager1()
+            Dim scriptManager As Telerik.Web.UI.RadScriptManager = Me.__BuildControlRadScriptManager1()
             parser.AddParsedSubObject(scriptManager)
-            outerLiteral = Me.__BuildControl__control9()
+            Dim outerLiteral As LiteralControl = Me.__BuildControl__control9()
             parser.AddParsedSubObject(outerLiteral)
-            panel = Me.__BuildControlMainPanel()
+            Dim panel As Telerik.Web.UI.RadAjaxPanel = Me.__BuildControlMainPanel()
             parser.AddParsedSubObject(panel)
-            endLiteral = Me.__BuildControl__control27()
+            Dim endLiteral As LiteralControl = Me.__BuildControl__control27()
             parser.AddParsedSubObject(endLiteral)
             Return ctrl
         End Function
@@ -673,19 +664,15 @@ Namespace ASP
             __ctrl.ViewStateEncryptionMode = System.Web.UI.ViewStateEncryptionMode.Always
             Me.InitializeCulture()
             Dim startLiteral As LiteralControl = Me.__BuildControl__control2()
-            Dim head As HtmlHead
-            Dim bodyLiteral As LiteralControl
-            Dim form As HtmlForm
-            Dim endLiteral As LiteralControl
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(startLiteral)
-            head = Me.__BuildControlHead1()
+            Dim head As HtmlHead = Me.__BuildControlHead1()
             parser.AddParsedSubObject(head)
-            bodyLiteral = Me.__BuildControl__control7()
+            Dim bodyLiteral As LiteralControl = Me.__BuildControl__control7()
             parser.AddParsedSubObject(bodyLiteral)
-            form = Me.__BuildControlform1()
+            Dim form As HtmlForm = Me.__BuildControlform1()
             parser.AddParsedSubObject(form)
-            endLiteral = Me.__BuildControl__control28()
+            Dim endLiteral As LiteralControl = Me.__BuildControl__control28()
             parser.AddParsedSubObject(endLiteral)
         End Sub
 
