@@ -179,9 +179,9 @@ Public Class passwords_shared_emailpasswordlink
             If ex.Message = "RedirectException" Then
                 HttpContext.Current.Response.Redirect(errorMessage, True)
             Else
-                HttpContext.Current.Session("ErrorCode") = ex.Message.ToString()
-                HttpContext.Current.Session("stacktrace") = ex.StackTrace.ToString()
-                Common.AddDebugInfoData("General Error", "Error Code = " & ex.Message.ToString() & ", StackTrace = " & ex.StackTrace.ToString(), "Error")
+                HttpContext.Current.Session("ErrorCode") = ex.Message
+                HttpContext.Current.Session("stacktrace") = ex.StackTrace
+                Common.AddDebugInfoData("General Error", "Error Code = " & ex.Message & ", StackTrace = " & ex.StackTrace, "Error")
             End If
         End Try
     End Sub
@@ -192,11 +192,11 @@ Public Class passwords_shared_emailpasswordlink
         If UserCombobox.SelectedValue <> "" Then
             SendEmail()
             Dim closejs As String = "Close_Window();"
-            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", closejs.ToString(), True)
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", closejs, True)
         ElseIf UserCombobox.Text <> "" Then
             SendEmail()
             Dim closejs As String = "Close_Window();"
-            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", closejs.ToString(), True)
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", closejs, True)
         End If
 
     End Sub
@@ -205,11 +205,9 @@ Public Class passwords_shared_emailpasswordlink
 
         Dim EmailBody As String = ""
         Dim EmailSubjectToLoad As String = ""
-        Dim dt As New DataTable
-
-        dt = EmailTemplate.QueryEmailTemplateByCategory("Permalink - Password")
+        Dim dt As DataTable = EmailTemplate.QueryEmailTemplateByCategory("Permalink - Password")
         If dt.Rows.Count = 0 Then
-            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString
+            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod().Name
             ' With endResponse False the request keeps running, so the caller gets an empty body
             ' and the subject is left unchanged.
             Response.Redirect("/error/recordnotfound.aspx", False)
@@ -243,7 +241,7 @@ Public Class passwords_shared_emailpasswordlink
         End If
 
         Dim closejs As String = "Close_Window();"
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", closejs.ToString(), True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", closejs, True)
 
     End Sub
 End Class
