@@ -26,6 +26,16 @@ Namespace Passwordstate
             Return Regex.Replace(Text, "<[^>]*>", "")
         End Function
 
+        ' Runs a query for one value; "" when it finds no row or a NULL.
+        Friend Shared Function ReturnScalarText(Sql As String, ParamArray Parameters() As SqlParameter) As String
+            Using conn As New SqlConnection(ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
+                Dim cmd As New SqlCommand(Sql, conn)
+                cmd.Parameters.AddRange(Parameters)
+                conn.Open()
+                Return If(cmd.ExecuteScalar(), "").ToString()
+            End Using
+        End Function
+
         Public Shared Sub AddDebugInfoData(DebugType As String, DebugDetails As String, DebugLevel As String)
             Using conn As New SqlConnection(ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
                 Dim cmd As New SqlCommand("INSERT INTO DebugInfo (DebugType, DebugDetails, DebugLevel) VALUES (@DebugType, @DebugDetails, @DebugLevel)", conn)

@@ -1,4 +1,3 @@
-Imports System.Configuration
 Imports System.Data.SqlClient
 
 Namespace Passwordstate
@@ -6,12 +5,8 @@ Namespace Passwordstate
     Public Class Password
 
         Public Shared Function ReturnPasswordTitle(PasswordID As Object) As String
-            Using conn As New SqlConnection(ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
-                Dim cmd As New SqlCommand("SELECT Title FROM Passwords WHERE PasswordID = @PasswordID", conn)
-                cmd.Parameters.AddWithValue("@PasswordID", If(PasswordID, DBNull.Value))
-                conn.Open()
-                Return If(cmd.ExecuteScalar(), "").ToString()
-            End Using
+            Return Common.ReturnScalarText("SELECT Title FROM Passwords WHERE PasswordID = @PasswordID",
+                New SqlParameter("@PasswordID", If(PasswordID, DBNull.Value)))
         End Function
 
     End Class
